@@ -1,0 +1,15 @@
+Module ModuleCommun
+
+    Friend Sub AppliquerModele(ByVal frm As Form)
+        frm.BackgroundImage = Nothing
+    End Sub
+    Friend Function LireNomDongle() As String
+        ' In VB a Nothing name equals "", so it also gets the demo label.
+        If (NomDongle <> "") Then
+            Return NomDongle
+        Else
+            Return My.Resources.lang.VersionDemonstration
+        End If
+    End Function
+
+End Module

@@ -1,5 +1,10 @@
 Module ModuleCommun
 
+    ''' <summary>
+    ''' Name of the licence dongle; only a dongle check sets it, so without one it stays Nothing.
+    ''' </summary>
+    Friend NomDongle As String
+
     Friend Sub AppliquerModele(ByVal frm As Form)
         frm.BackgroundImage = Nothing
     End Sub

@@ -79,6 +79,7 @@ Public Class FormFirmware
                     pbMiseJourDecodeur.Visible = False
                     ' Clearing _Envoi lets the form close again.
                     _Envoi = False
+                    btOK.Text = My.Resources.lang.OK
                     btOK.Enabled = True
                     btFermer.Enabled = True
                     If (e.Succes) Then
@@ -111,6 +112,9 @@ Public Class FormFirmware
                     ' This is set only once MiseAJourFirmware returns. If it throws, the buttons
                     ' come back and nothing is marked as sent.
                     _Envoi = True
+                    ' While sending, OK becomes the cancel of the send.
+                    btOK.Text = My.Resources.lang.Annuler
+                    btOK.Enabled = True
                     If (Me.Chronometre.EstConnexionEthernet) Then
                         pbMiseJourDecodeur.Style = ProgressBarStyle.Marquee
                     End If

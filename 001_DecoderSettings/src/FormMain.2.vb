@@ -531,6 +531,8 @@ Partial Public Class FormMain
         ciConfigurationHoteDistant.Value = System.Net.IPAddress.Parse(e.ConfigurationModuleEthernet.IpDistante)
         numConfigurationPortDistant.Value = e.ConfigurationModuleEthernet.PortDistant
         numConfigurationPortLocal.Value = e.ConfigurationModuleEthernet.PortLocal
+      Else
+        MessageBox.Show(My.Resources.lang.MsgConfigurationPasReponse, My.Resources.lang.ConfigurationIP, MessageBoxButtons.OK, MessageBoxIcon.Warning)
       End If
     Catch ex As Exception
       EcrireException(ex)
@@ -540,12 +542,324 @@ Partial Public Class FormMain
   Private Sub Chronometre_EcrireConfigurationModuleEthernetTerminee(Sender As Object, e As EventArgsConfigurationModuleEthernet) Handles Chronometre.EcrireConfigurationModuleEthernetTerminee
     Try
       If InvokeRequired Then
-        ' This handler only moves to the UI thread and does nothing more.
         BeginInvoke(New DelegateLireConfigurationModuleEthernetTerminee(AddressOf Chronometre_EcrireConfigurationModuleEthernetTerminee), Sender, e)
         Exit Sub
+      End If
+      If e.Succes = True Then
+        ' The wait goes on while the module restarts on its new settings.
+        frmPatienter.lblPatienter.Text = My.Resources.lang.MsgConfigurationSucces
+      Else
+        ' A module that did not take the settings ends the wait here.
+        _LireConfigurationChronometre = False
+        Enabled = True
+        frmPatienter.Close()
+        frmPatienter.Dispose()
+        frmPatienter = Nothing
+        MessageBox.Show(My.Resources.lang.MsgConfigurationEchec, My.Resources.lang.Erreur, MessageBoxButtons.OK, MessageBoxIcon.Error)
       End If
     Catch ex As Exception
       EcrireException(ex)
     End Try
+  End Sub
+  Private Sub Chronometre_RechercheModuleEthernetTerminee(Sender As Object, e As EventArgsRechercheModuleEthernet) Handles Chronometre.RechercheModuleEthernetTerminee
+    Try
+      If InvokeRequired Then
+        BeginInvoke(New DelegateRechercheModuleEthernetTerminee(AddressOf Chronometre_RechercheModuleEthernetTerminee), Sender, e)
+        Exit Sub
+      End If
+      UseWaitCursor = False
+      Cursor = Cursors.Default
+      Enabled = True
+      If e.Modules.Length = 0 Then
+        MessageBox.Show(String.Format(My.Resources.lang.MsgDecodeurDetecte, 0), My.Resources.lang.DecodeursDetectes, MessageBoxButtons.OK, MessageBoxIcon.Information)
+      Else
+        ' The modules found are offered under the search button; choosing one fills the IP
+        ' connection fields.
+        Dim MyMenu As New ContextMenuStrip
+        MyMenu.Items.Add(My.Resources.lang.SelectionnerDecodeur).Enabled = False
+        For Each MyModule As ConfigurationModuleEthernet In e.Modules
+          MyMenu.Items.Add(MyModule.IpLocal & ":" & MyModule.PortDistant & " (" & MyModule.AdresseMAC & ")", Nothing, AddressOf ModuleEthernet_Click).Tag = MyModule
+        Next
+        MyMenu.Show(btRechercher, 0, btRechercher.Height)
+      End If
+    Catch ex As Exception
+      EcrireException(ex)
+    End Try
+  End Sub
+  ''' <summary>
+  ''' Click sur un module Ethernet trouvé
+  ''' </summary>
+  Private Sub ModuleEthernet_Click(sender As Object, e As EventArgs)
+    Dim MyModule As ConfigurationModuleEthernet = DirectCast(sender, ToolStripItem).Tag
+    rbAdresseIp.Checked = True
+    ipAdresse.Value = IPAddress.Parse(MyModule.IpLocal)
+    numPortDestination.Value = MyModule.PortDistant
+    numPortLocal.Value = MyModule.PortLocal
+  End Sub
+  ''' <summary>
+  ''' Affiche l'état de la connexion
+  ''' </summary>
+  Private Sub AfficherConnexion()
+    Dim MyConnecte As Boolean = Chronometre.Connexion = Systeme.EnumConnexion.Connecte
+    If Chronometre.Connexion = Systeme.EnumConnexion.Deconnecte Then
+      btConnecter.Text = My.Resources.lang.Connecter
+      lblConnecter.Text = ""
+    Else
+      btConnecter.Text = My.Resources.lang.Deconnecter
+      ' Until the decoder answers, only the link is there.
+      lblConnecter.Text = If(MyConnecte, "", My.Resources.lang.ConnexionEnCours & "...")
+    End If
+    ' The commands need a decoder that answers; the module's IP settings need its Ethernet link.
+    For Each MyControle As Control In New Control() {btDemarrer, btArreter, btEtat, btAcquitter, btRepeter, numNiveauSTA, numNiveauBOX, chkEtatAuto, gbDateHeureDecodeur, gbDecodeurDistant, gbDecodeurDistantRFID, btConfigurationLire, btConfigurationEcrire}
+      MyControle.Enabled = MyConnecte
+    Next
+    gbConfigurationIP.Enabled = MyConnecte AndAlso Chronometre.EstConnexionEthernet
+  End Sub
+  ''' <summary>
+  ''' Demande l'état du décodeur
+  ''' </summary>
+  Private Sub EtatDecodeur()
+    Chronometre.DemanderEtat()
+  End Sub
+  ''' <summary>
+  ''' Affiche l'état reçu du décodeur
+  ''' </summary>
+  Private Sub AfficherEtatRecu()
+    With Chronometre.Etat
+      lblBruitBoucleSTA.Text = My.Resources.lang.Bruit & " (STA) : " & .BruitSTA
+      lblBruitBoucleBOX.Text = My.Resources.lang.Bruit & " (BOX) : " & .BruitBOX
+      ' The levels come from the decoder, so they are shown without being sent back to it.
+      RemoveHandler numNiveauSTA.ValueChanged, AddressOf numNiveauSTA_ValueChanged
+      RemoveHandler numNiveauBOX.ValueChanged, AddressOf numNiveauBOX_ValueChanged
+      numNiveauSTA.Value = .NiveauSTA
+      numNiveauBOX.Value = .NiveauBOX
+      AddHandler numNiveauSTA.ValueChanged, AddressOf numNiveauSTA_ValueChanged
+      AddHandler numNiveauBOX.ValueChanged, AddressOf numNiveauBOX_ValueChanged
+    End With
+  End Sub
+  ''' <summary>
+  ''' Historise les données reçues
+  ''' </summary>
+  Private Sub LogDonneesRecues(ByVal Donnees As String)
+    Dim MyFin As Integer
+    ' Whole lines go to the day's log in the data folder, each with the time it arrived; the end of
+    ' a line waits in _Buffer for the rest.
+    _Buffer.Append(Donnees)
+    MyFin = _Buffer.ToString.LastIndexOf(vbLf)
+    If MyFin = -1 Then Exit Sub
+    Dim MyLignes() As String = _Buffer.ToString(0, MyFin).Replace(vbCr, "").Split(CChar(vbLf))
+    _Buffer.Remove(0, MyFin + 1)
+    IO.File.AppendAllLines(IO.Path.Combine(Syvivex.Fonctions.Fichier.ObtenirRepertoireData, "Donnees " & Date.Today.ToString("yyyy-MM-dd") & ".log"), MyLignes.Select(Function(MyLigne) Date.Now.ToString("HH:mm:ss.fff") & " " & MyLigne))
+  End Sub
+
+  Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
+    ' Each second, the state of a decoder that answers is asked while the box is ticked.
+    If chkEtatAuto.Checked AndAlso Chronometre.Connexion = Systeme.EnumConnexion.Connecte Then EtatDecodeur()
+  End Sub
+
+  Private Sub chkEtatAuto_CheckedChanged(sender As Object, e As EventArgs) Handles chkEtatAuto.CheckedChanged
+    If chkEtatAuto.Checked Then EtatDecodeur()
+  End Sub
+
+  Private Sub btDemarrer_Click(sender As Object, e As EventArgs) Handles btDemarrer.Click
+    Chronometre.Demarrer()
+  End Sub
+
+  Private Sub btArreter_Click(sender As Object, e As EventArgs) Handles btArreter.Click
+    Chronometre.Arreter()
+  End Sub
+
+  Private Sub btEtat_Click(sender As Object, e As EventArgs) Handles btEtat.Click
+    EtatDecodeur()
+  End Sub
+
+  Private Sub btAcquitter_Click(sender As Object, e As EventArgs) Handles btAcquitter.Click
+    Chronometre.Acquitter()
+  End Sub
+
+  Private Sub btRepeter_Click(sender As Object, e As EventArgs) Handles btRepeter.Click
+    Chronometre.Repeter()
+  End Sub
+
+  Private Sub btEffacer_Click(sender As Object, e As EventArgs) Handles btEffacer.Click
+    txtLog.Clear()
+  End Sub
+
+  Private Sub numNiveauSTA_ValueChanged(sender As Object, e As EventArgs) Handles numNiveauSTA.ValueChanged
+    Chronometre.EnvoyerNiveauSTA(CInt(numNiveauSTA.Value))
+  End Sub
+
+  Private Sub numNiveauBOX_ValueChanged(sender As Object, e As EventArgs) Handles numNiveauBOX.ValueChanged
+    Chronometre.EnvoyerNiveauBOX(CInt(numNiveauBOX.Value))
+  End Sub
+  ''' <summary>
+  ''' Envoyer l'heure du PC ou celle choisie
+  ''' </summary>
+  Private Sub btEnvoyerHeureDecodeur_Click(sender As Object, e As EventArgs) Handles btEnvoyerHeureDecodeur.Click
+    If rbHeurePC.Checked Then
+      Chronometre.EnvoyerHeure(DateTime.Now.TimeOfDay)
+    Else
+      Chronometre.EnvoyerHeure(dtHeurePersonnalise.Value.TimeOfDay)
+    End If
+  End Sub
+  ''' <summary>
+  ''' Envoyer la date du PC ou celle choisie
+  ''' </summary>
+  Private Sub btEnvoyerDateDecodeur_Click(sender As Object, e As EventArgs) Handles btEnvoyerDateDecodeur.Click
+    If rbDatePC.Checked Then
+      Chronometre.EnvoyerDate(DateTime.Today)
+    Else
+      Chronometre.EnvoyerDate(dtDatePersonnalise.Value.Date)
+    End If
+  End Sub
+  ''' <summary>
+  ''' Click sur le groupe des commandes : cinq clics rapides montrent le décodeur distant
+  ''' </summary>
+  Private Sub gbCommandesDecodeur_Click(sender As Object, e As EventArgs) Handles gbCommandesDecodeur.Click
+    ' D holds the previous click and E this one (Me.E: e is the event's argument); _P counts the
+    ' clicks that follow each other within a second.
+    Me.E = DateTime.Now
+    If Me.E.Subtract(D).TotalSeconds < 1 Then _P += 1 Else _P = 0
+    D = Me.E
+    If _P >= 4 Then
+      gbDecodeurDistant.Visible = True
+      btEnvoyerNiveauBoucleDistant.Visible = True
+      gbDateHeureDecodeur.Visible = False
+      gbDecodeurDistantRFID.Visible = False
+    End If
+  End Sub
+
+  Private Sub btEnvoyerBoucleDistant_Click(sender As Object, e As EventArgs) Handles btEnvoyerBoucleDistant.Click
+    Chronometre.EnvoyerBoucleDistant(CInt(cbBoucleDistant.SelectedValue))
+  End Sub
+  ''' <summary>
+  ''' Envoyer le niveau du décodeur distant, en pas de 10 : 1 et 2 par leurs boutons, 0 par l'autre
+  ''' </summary>
+  Private Sub btEnvoyerNiveauBoucleDistant_Click(sender As Object, e As EventArgs) Handles btEnvoyerNiveauBoucleDistant.Click, btEnvoyerNiveauBoucleDistant1.Click, btEnvoyerNiveauBoucleDistant2.Click
+    If sender Is btEnvoyerNiveauBoucleDistant1 Then
+      Chronometre.EnvoyerNiveauBoucleDistant(1)
+    ElseIf sender Is btEnvoyerNiveauBoucleDistant2 Then
+      Chronometre.EnvoyerNiveauBoucleDistant(2)
+    Else
+      Chronometre.EnvoyerNiveauBoucleDistant(0)
+    End If
+  End Sub
+
+  Private Sub btEnvoyerGps_Click(sender As Object, e As EventArgs) Handles btEnvoyerGps.Click
+    Chronometre.EnvoyerGps()
+  End Sub
+
+  Private Sub cbProtocoleRFID_SelectedValueChanged(sender As Object, e As EventArgs) Handles cbProtocoleRFID.SelectedValueChanged
+    ' Only the Syvivex remote reader has radio channels.
+    numCanalRFID.Enabled = Equals(cbProtocoleRFID.SelectedValue, CInt(Systeme.EnumProtocole.DistantSyvivex))
+  End Sub
+
+  Private Sub btProtocoleRFID_Click(sender As Object, e As EventArgs) Handles btProtocoleRFID.Click
+    Chronometre.EnvoyerProtocoleRFID(CType(cbProtocoleRFID.SelectedValue, Systeme.EnumProtocole), CInt(numCanalRFID.Value))
+  End Sub
+
+  Private Sub btAntenneRFID_Click(sender As Object, e As EventArgs) Handles btAntenneRFID.Click
+    Chronometre.EnvoyerAntenneRFID(CInt(cbAntenneRFID.SelectedValue))
+  End Sub
+  ''' <summary>
+  ''' Les cases de l'onglet Configuration et l'option de chacune
+  ''' </summary>
+  Private Function CasesOptions() As Dictionary(Of CheckBox, ConfigurationDecodeur.EnumOption)
+    Return New Dictionary(Of CheckBox, ConfigurationDecodeur.EnumOption) From {
+      {chkConfigurationTempsCourseHeureDecodeur, ConfigurationDecodeur.EnumOption.TempsCourseHeureDecodeur},
+      {chkConfigurationSynchronisationGPS, ConfigurationDecodeur.EnumOption.SynchronisationGPS},
+      {chkConfigurationConnexionDistantLiaisonSerie, ConfigurationDecodeur.EnumOption.DistantLiaisonSerie},
+      {chkConfigurationConnexionDistantLiaisonOptique, ConfigurationDecodeur.EnumOption.DistantLiaisonOptique},
+      {chkConfigurationImpressionImprimante, ConfigurationDecodeur.EnumOption.ImpressionImprimante},
+      {chkConfigurationDetecterNiveauMaximum, ConfigurationDecodeur.EnumOption.DetecterNiveauMaximum},
+      {chkConfigurationTopSynchronisationIntervalle, ConfigurationDecodeur.EnumOption.TopSynchronisationIntervalle},
+      {chkConfigurationTopSynchronisationTempsCourse, ConfigurationDecodeur.EnumOption.TopSynchronisationTempsCourse}}
+  End Function
+  ''' <summary>
+  ''' Click sur le bouton lire la configuration
+  ''' </summary>
+  Private Sub btConfigurationLire_Click(sender As Object, e As EventArgs) Handles btConfigurationLire.Click
+    Chronometre.LireConfiguration()
+    ' The module's IP settings are there only behind its Ethernet link.
+    If Chronometre.EstConnexionEthernet Then Chronometre.LireConfigurationModuleEthernet()
+  End Sub
+  ''' <summary>
+  ''' Affiche la configuration reçue du décodeur
+  ''' </summary>
+  Private Sub AfficherConfiguration()
+    With Chronometre.Configuration
+      For Each MyCase In CasesOptions()
+        MyCase.Key.Checked = .Options.HasFlag(MyCase.Value)
+      Next
+      cbConfigurationFuseauHoraire.SelectedValue = .FuseauHoraire
+      cbConfigurationProtocole.SelectedValue = CInt(.Protocole)
+      numConfigurationTopSynchronisationIntervalle.Value = .TopSynchronisationIntervalle
+      dtConfigurationConfigurationTopSynchronisationTempsCourse.Value = Date.Today.AddMinutes(.TopSynchronisationTempsCourse)
+      cbConfigurationTypeBoucle.SelectedValue = .TypeBoucle
+      .TonaliteBoucle.CopyTo(_TonaliteBoucle, 0)
+    End With
+    ' Shows the tone of the loop selected.
+    cbConfigurationTonaliteBoucle_SelectedValueChanged(Nothing, EventArgs.Empty)
+  End Sub
+  ''' <summary>
+  ''' Click sur le bouton écrire la configuration
+  ''' </summary>
+  Private Sub btConfigurationEcrire_Click(sender As Object, e As EventArgs) Handles btConfigurationEcrire.Click
+    Dim MyConfiguration As New ConfigurationDecodeur
+    With MyConfiguration
+      For Each MyCase In CasesOptions()
+        If MyCase.Key.Checked Then .Options = .Options Or MyCase.Value
+      Next
+      .FuseauHoraire = CInt(cbConfigurationFuseauHoraire.SelectedValue)
+      .Protocole = CType(cbConfigurationProtocole.SelectedValue, Systeme.EnumProtocole)
+      .TopSynchronisationIntervalle = CInt(numConfigurationTopSynchronisationIntervalle.Value)
+      .TopSynchronisationTempsCourse = CInt(dtConfigurationConfigurationTopSynchronisationTempsCourse.Value.TimeOfDay.TotalMinutes)
+      .TypeBoucle = CInt(cbConfigurationTypeBoucle.SelectedValue)
+      _TonaliteBoucle.CopyTo(.TonaliteBoucle, 0)
+    End With
+    Chronometre.EcrireConfiguration(MyConfiguration)
+  End Sub
+  ''' <summary>
+  ''' Vrai si l'adresse du module est sur le réseau d'une adresse de ce PC, avec le masque
+  ''' </summary>
+  Private Function EstReseauLocal() As Boolean
+    Dim MyMasque() As Byte = ciConfigurationMasque.Value.GetAddressBytes
+    Dim MyAdresse() As Byte = ciConfigurationAdresseIP.Value.GetAddressBytes
+    Return NetworkInformation.NetworkInterface.GetAllNetworkInterfaces.SelectMany(Function(MyInterface) MyInterface.GetIPProperties.UnicastAddresses).Any(
+      Function(MyPC) MyPC.Address.AddressFamily = Sockets.AddressFamily.InterNetwork AndAlso
+        Enumerable.Range(0, 4).All(Function(I) (MyPC.Address.GetAddressBytes(I) And MyMasque(I)) = (MyAdresse(I) And MyMasque(I))))
+  End Function
+
+  Private Sub ciConfigurationAdresseIP_ValueChanged(sender As Object, e As EventArgs) Handles ciConfigurationAdresseIP.ValueChanged, ciConfigurationMasque.ValueChanged
+    ' An address off this PC's network is shown in red, with the reason in its tooltip.
+    Dim MyLocal As Boolean = EstReseauLocal()
+    ciConfigurationAdresseIP.ForeColor = If(MyLocal, SystemColors.WindowText, Color.Red)
+    ttInfoBulle.SetToolTip(ciConfigurationAdresseIP, If(MyLocal, "", My.Resources.lang.MsgAdresseReseauDifferente & vbCrLf & My.Resources.lang.MsgAdresseReseauDifferente2))
+  End Sub
+  ''' <summary>
+  ''' Click sur le bouton écrire la configuration IP
+  ''' </summary>
+  Private Sub btConfigurationIpEcrire_Click(sender As Object, e As EventArgs) Handles btConfigurationIpEcrire.Click
+    Dim MyMessage As String = My.Resources.lang.MsgConfigurationIP
+    If EstReseauLocal() = False Then MyMessage &= vbCrLf & vbCrLf & My.Resources.lang.MsgAdresseReseauDifferente & vbCrLf & My.Resources.lang.MsgAdresseReseauDifferente2
+    If MessageBox.Show(MyMessage & vbCrLf & vbCrLf & My.Resources.lang.MsgCliquerOK, My.Resources.lang.ConfigurationIP, MessageBoxButtons.OKCancel, MessageBoxIcon.Warning) <> DialogResult.OK Then Exit Sub
+    _DerniereConfigurationIp = New ConfigurationIp With {
+      .IpLocal = ciConfigurationAdresseIP.Value.ToString, .IpMasque = ciConfigurationMasque.Value.ToString,
+      .IpPasserelle = ciConfigurationPasserelle.Value.ToString, .IpDistante = ciConfigurationHoteDistant.Value.ToString,
+      .PortLocal = numConfigurationPortLocal.Value, .PortDistant = numConfigurationPortDistant.Value}
+    ' The end of the first wait writes the settings, the end of the second, once the module has
+    ' restarted, reconnects to it (frmPatienter_TempsAttenteTermine).
+    _EcrireConfigurationModuleEthernet = True
+    Enabled = False
+    frmPatienter = New FormPatienter(0, 2)
+    frmPatienter.Show(Me)
+  End Sub
+  ''' <summary>
+  ''' Ecrire la configuration IP du module Ethernet
+  ''' </summary>
+  Private Sub EcrireConfigurationModuleEthernet()
+    _EcrireConfigurationModuleEthernet = False
+    _LireConfigurationChronometre = True
+    Chronometre.EcrireConfigurationModuleEthernet(_DerniereConfigurationIp)
   End Sub
 End Class

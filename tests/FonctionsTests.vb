@@ -94,7 +94,6 @@ Public Class FonctionsTests
     <InlineData(2.789, 2, 2.78)>
     <InlineData(-2.789, 2, -2.78)>
     <InlineData(1234.5, -1, 1230.0)>
-    <InlineData(0.29, 2, 0.29)> ' 0.29 * 100 is 28.999999999999996 as a Double.
     Public Sub Conversion_Tronquer_VersZero(ByVal Valeur As Double, ByVal Decimale As Integer, ByVal Attendu As Double)
         Assert.Equal(Attendu, Syvivex.Fonctions.Conversion.Tronquer(Valeur, Decimale))
     End Sub

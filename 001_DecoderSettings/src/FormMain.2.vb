@@ -600,20 +600,21 @@ Partial Public Class FormMain
   ''' Affiche l'état de la connexion
   ''' </summary>
   Private Sub AfficherConnexion()
-    Dim MyConnecte As Boolean = Chronometre.Connexion = Systeme.EnumConnexion.Connecte
-    If Chronometre.Connexion = Systeme.EnumConnexion.Deconnecte Then
+    Dim MyOuvert As Boolean = Chronometre.Connexion <> Systeme.EnumConnexion.Deconnecte
+    If MyOuvert = False Then
       btConnecter.Text = My.Resources.lang.Connecter
       lblConnecter.Text = ""
     Else
       btConnecter.Text = My.Resources.lang.Deconnecter
       ' Until the decoder answers, only the link is there.
-      lblConnecter.Text = If(MyConnecte, "", My.Resources.lang.ConnexionEnCours & "...")
+      lblConnecter.Text = If(Chronometre.Connexion = Systeme.EnumConnexion.Connecte, "", My.Resources.lang.ConnexionEnCours & "...")
     End If
-    ' The commands need a decoder that answers; the module's IP settings need its Ethernet link.
+    ' The commands need an open link, which may carry them before the decoder's first answer; the
+    ' module's IP settings need its Ethernet link.
     For Each MyControle As Control In New Control() {btDemarrer, btArreter, btEtat, btAcquitter, btRepeter, numNiveauSTA, numNiveauBOX, chkEtatAuto, gbDateHeureDecodeur, gbDecodeurDistant, gbDecodeurDistantRFID, btConfigurationLire, btConfigurationEcrire}
-      MyControle.Enabled = MyConnecte
+      MyControle.Enabled = MyOuvert
     Next
-    gbConfigurationIP.Enabled = MyConnecte AndAlso Chronometre.EstConnexionEthernet
+    gbConfigurationIP.Enabled = MyOuvert AndAlso Chronometre.EstConnexionEthernet
   End Sub
   ''' <summary>
   ''' Demande l'état du décodeur

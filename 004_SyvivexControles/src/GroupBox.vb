@@ -10,6 +10,17 @@ Public Class GroupBox
     Private _TextFont As Font = Control.DefaultFont
     Private _UtiliserGDI As Boolean = True
 
+    Public Sub New()
+        ' Every click raises Click, a quick second one too: no double click takes it.
+        SetStyle(ControlStyles.StandardDoubleClick, False)
+    End Sub
+
+    Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+        MyBase.OnMouseUp(e)
+        ' Mono still counts a quick second click as a double one, which raises no Click.
+        If e.Clicks > 1 Then OnClick(e)
+    End Sub
+
     ''' <summary>
     ''' Control's DoubleBuffered, made public so that the designer can set it.
     ''' </summary>

@@ -48,6 +48,9 @@ Partial Public Class FormMain
     ' The UI culture must be set before AfficherTexteCulture, or the resource strings load in the
     ' previous language.
     My.Application.ChangeUICulture(_MesParametres.Langue)
+    ' Handlers that come back from the decoder's threads through BeginInvoke run in those threads'
+    ' culture, so the strings are asked in this one.
+    My.Resources.lang.Culture = My.Application.UICulture
     Try
       MyImage = My.Resources.ResourceManager.GetObject(Syvivex.Fonctions.Langue.ObtenirNomFichierDrapeau(_MesParametres.Langue))
     Catch ex As Exception

@@ -1136,7 +1136,6 @@ Partial Class FormMain
         Me.cbProtocoleRFID.Location = New System.Drawing.Point(138, 21)
         Me.cbProtocoleRFID.Name = "cbProtocoleRFID"
         Me.cbProtocoleRFID.Size = New System.Drawing.Size(227, 21)
-        Me.cbProtocoleRFID.Sorted = True
         Me.cbProtocoleRFID.TabIndex = 0
         '
         'btProtocoleRFID

@@ -345,7 +345,8 @@ Public Class Camera
                                 Integer.TryParse(_Encodage.GetString(ConnexionHttp.Buffer, Ixd, _IndexImage - 4 - Ixd), _TailleImage)
                             End If
                         End If
-                    Else
+                    End If
+                    If _TailleImage <> 0 Then
                         If ConnexionHttp.IndexBuffer - _IndexImage >= _TailleImage Then
                             Dim ImageRecue As New ImageRecue(_TailleImage, _DateHeureConnexion.Add(_StopWatch.Elapsed))
                             Array.Copy(ConnexionHttp.Buffer, _IndexImage, ImageRecue.Octets, 0, _TailleImage)

@@ -224,13 +224,13 @@ Public Class Camera
         EnvoyerCommande(EnumCommande.Zoom, "rzoom=" & Valeur.ToString)
     End Sub
     Public Sub MiseAuPoint(ByVal Valeur As Integer)
-        EnvoyerCommande(EnumCommande.Zoom, "rfocus=" & Valeur.ToString)
+        EnvoyerCommande(EnumCommande.MiseAuPoint, "rfocus=" & Valeur.ToString)
     End Sub
     Public Sub Optique(ByVal Valeur As Integer)
-        EnvoyerCommande(EnumCommande.Zoom, "riris=" & Valeur.ToString)
+        EnvoyerCommande(EnumCommande.Optique, "riris=" & Valeur.ToString)
     End Sub
     Public Sub Luminosite(ByVal Valeur As Integer)
-        EnvoyerCommande(EnumCommande.Zoom, "rbrightness=" & Valeur.ToString)
+        EnvoyerCommande(EnumCommande.Luminosite, "rbrightness=" & Valeur.ToString)
     End Sub
     Public Sub MiseAuPointAutomatiqueOpticsSetup()
         EnvoyerCommande(EnumCommande.MiseAuPointAutomatiqueOpticsSetup, "autofocus=perform")
@@ -239,7 +239,7 @@ Public Class Camera
         EnvoyerCommande(EnumCommande.ZoomOpticsSetup, "rzoom=" & (Valeur / 100).ToString(Globalization.CultureInfo.InvariantCulture))
     End Sub
     Public Sub MiseAuPointOpticsSetup(ByVal Valeur As Integer)
-        EnvoyerCommande(EnumCommande.ZoomOpticsSetup, "rfocus=" & (Valeur / 100).ToString(Globalization.CultureInfo.InvariantCulture))
+        EnvoyerCommande(EnumCommande.MiseAuPointOpticsSetup, "rfocus=" & (Valeur / 100).ToString(Globalization.CultureInfo.InvariantCulture))
     End Sub
     Private Sub EnvoyerCommande(ByVal Commande As EnumCommande, Optional ByVal Arguments As String = "")
         Try
@@ -255,7 +255,7 @@ Public Class Camera
                     _NbOctets = 0
                 Case EnumCommande.LireResolutions, EnumCommande.LireAdresseMAC, EnumCommande.LirePTZSupport, EnumCommande.LireOpticsSetup
                     ConnexionHttp.RequeteHttp = WebRequest.Create("http://" & _AdresseIp & "/axis-cgi/param.cgi?action=list&usergroup=admin&" & Arguments)
-                Case EnumCommande.Panoramique, EnumCommande.Inclinaison, EnumCommande.Zoom, EnumCommande.MiseAuPointAutomatique, EnumCommande.OptiqueAutomatique
+                Case EnumCommande.Panoramique, EnumCommande.Inclinaison, EnumCommande.Zoom, EnumCommande.Luminosite, EnumCommande.MiseAuPoint, EnumCommande.Optique, EnumCommande.MiseAuPointAutomatique, EnumCommande.OptiqueAutomatique
                     ConnexionHttp.RequeteHttp = WebRequest.Create("http://" & _AdresseIp & "/axis-cgi/com/ptz.cgi?" & Arguments)
                 Case EnumCommande.MiseAuPointAutomatiqueOpticsSetup, EnumCommande.MiseAuPointOpticsSetup, EnumCommande.ZoomOpticsSetup
                     ConnexionHttp.RequeteHttp = WebRequest.Create("http://" & _AdresseIp & "/axis-cgi/opticssetup.cgi?" & Arguments)

@@ -24,7 +24,7 @@ Module CameraSimulee
         {"root.PTZ.Support.S1.AutoFocus", "true"}, {"root.PTZ.Support.S1.AutoIris", "true"},
         {"root.PTZ.Position.S1.Pan", "0"}, {"root.PTZ.Position.S1.Tilt", "0"}, {"root.PTZ.Position.S1.Zoom", "0"},
         {"root.PTZ.Position.S1.Focus", "0"}, {"root.PTZ.Position.S1.Iris", "0"}, {"root.PTZ.Position.S1.Brightness", "0"},
-        {"root.PTZ.Position.S1.AutoFocus", "on"}, {"root.PTZ.Position.S1.AutoIris", "on"},
+        {"root.PTZ.Position.S1.AutoFocus", "On"}, {"root.PTZ.Position.S1.AutoIris", "On"},
         {"root.Properties.ImageSource.OpticsSetup", "yes"},
         {"root.OpticsSetup.Zoom", "0"}, {"root.OpticsSetup.Focus", "0"}, {"root.OpticsSetup.AutoFocus", "none"}}
 

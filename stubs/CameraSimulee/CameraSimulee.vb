@@ -51,12 +51,13 @@ Module CameraSimulee
     Private Sub Repondre(ByVal Contexte As HttpListenerContext)
         Dim Requete As HttpListenerRequest = Contexte.Request
         Dim Reponse As HttpListenerResponse = Contexte.Response
-        Console.WriteLine(Requete.Url.PathAndQuery)
         Try
             If Requete.Headers("Authorization") <> _Autorisation Then
+                Console.WriteLine("401 " & Requete.Url.PathAndQuery)
                 Reponse.StatusCode = 401
                 Reponse.AddHeader("WWW-Authenticate", "Basic realm=""CameraSimulee""")
             Else
+                Console.WriteLine(Requete.Url.PathAndQuery)
                 Select Case Requete.Url.AbsolutePath
                     Case "/axis-cgi/mjpg/video.cgi"
                         EnvoyerVideo(Requete, Reponse)
@@ -72,7 +73,7 @@ Module CameraSimulee
             End If
             Reponse.Close()
         Catch ex As Exception
-            ' The client left (end of a video stream).
+            ' A request that fails is cut: so ends a video stream whose client left.
             Console.WriteLine(Requete.Url.AbsolutePath & ": end (" & ex.GetType.Name & ")")
             Reponse.Abort()
         End Try

@@ -564,6 +564,7 @@ Partial Public Class FormMain
       EcrireException(ex)
     End Try
   End Sub
+
   Private Sub Chronometre_RechercheModuleEthernetTerminee(Sender As Object, e As EventArgsRechercheModuleEthernet) Handles Chronometre.RechercheModuleEthernetTerminee
     Try
       If InvokeRequired Then

@@ -80,12 +80,12 @@ Namespace Connexion
             Dim Source As IPEndPoint = Nothing, Octets() As Byte
             Try
                 Octets = _Client.EndReceive(ar, Source)
+                Recevoir(Octets)
                 _Client.BeginReceive(AddressOf Recu, Nothing)
             Catch ex As Exception
                 ' The link was closed (Mono: a SocketException, .NET: ObjectDisposedException).
                 Return
             End Try
-            Recevoir(Octets)
         End Sub
 
         Public Overrides Sub Envoyer(ByVal Octets() As Byte)

@@ -64,4 +64,15 @@ Public Class FormFirmwareTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Dialogue_SansConnexion_NeConnectePasEtLacheLeDecodeur()
+        AvecFormMain(ReglagesIp(DecodeurSimule.PortLibre()), Sub(F)
+            F.BeginInvoke(New Action(Sub() Application.OpenForms.OfType(Of FormFirmware).Single().Close()))
+            F.tsmiMiseJourDecodeur.PerformClick()
+            Assert.Equal({"Deconnecte", "Connecter"}, {F.Chronometre.Connexion.ToString, F.btConnecter.Text})
+            ' The closed dialog no longer handles the decoder's update events.
+            Assert.Null(GetType(Systeme).GetField("MiseAJourProgressionEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(F.Chronometre))
+        End Sub)
+    End Sub
+
 End Class

@@ -30,10 +30,14 @@ Public Class FormMainTests
     <Fact>
     Public Sub Langue_AnglaisGardeDansLesReglages()
         AvecFormMain(ReglagesIp(2100), Sub(F)
+            F.cbProtocole.SelectedIndex = 4
+            F.cbConfigurationFuseauHoraire.SelectedValue = 90
             F.tsmiLangue.DropDownItems(1).PerformClick()
             Assert.Equal({"Language", "Connect", "Serial port :", "Commands"}, {F.tsmiLangue.Text, F.btConnecter.Text, F.rbPortSerie.Text, F.tpCommandes.Text})
+            ' The lists, made again in English, keep what was chosen in them.
+            Assert.Equal({"CP540 WP27", "GMT +01:30"}, {F.cbProtocole.Text, F.cbConfigurationFuseauHoraire.Text})
             F.Close()
-            Assert.Equal("en", Parametres.Lire().Langue)
+            Assert.Equal("en 4", Parametres.Lire().Langue & " " & Parametres.Lire().Protocole)
         End Sub)
     End Sub
 
@@ -93,6 +97,24 @@ Public Class FormMainTests
             F.btConnecter.PerformClick()
             Assert.Equal({"Connecter", "", ""}, {F.btConnecter.Text, F.lblConnecter.Text, F.txtLog.Text})
             Assert.False(F.Timer1.Enabled OrElse F.btDemarrer.Enabled)
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Connexion_SansReponseSeDeconnecte_SansPortSerieRien()
+        AvecFormMain(ReglagesIp(DecodeurSimule.PortLibre()), Sub(F)
+            ' While no decoder has answered, the button reads Déconnecter, and so it closes the link.
+            F.btConnecter.PerformClick()
+            Assert.Equal({"Connexion_En_Cours", "Déconnecter"}, {F.Chronometre.Connexion.ToString, F.btConnecter.Text})
+            F.btConnecter.PerformClick()
+            Assert.Equal({"Deconnecte", "Connecter"}, {F.Chronometre.Connexion.ToString, F.btConnecter.Text})
+            Assert.False(F.Timer1.Enabled)
+            ' A serial link with no port chosen opens nothing.
+            F.rbPortSerie.Checked = True
+            F.cbPortSerie.Items.Clear()
+            F.btConnecter.PerformClick()
+            Assert.Equal({"Deconnecte", "Connecter"}, {F.Chronometre.Connexion.ToString, F.btConnecter.Text})
+            Assert.False(F.Timer1.Enabled)
         End Sub)
     End Sub
 

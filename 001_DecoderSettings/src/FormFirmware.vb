@@ -135,6 +135,9 @@ Public Class FormFirmware
     Private Sub FormUpdateDecodeur_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If (_Envoi) Then
             e.Cancel = True
+        Else
+            ' The decoder outlives this form, so the form lets go of its events when it closes.
+            Me.Chronometre = Nothing
         End If
     End Sub
 End Class

@@ -66,7 +66,13 @@ Partial Public Class FormMain
     Dim myTmi As ToolStripMenuItem
     myTmi = DirectCast(sender, ToolStripMenuItem)
     _MesParametres.Langue = myTmi.Tag.ToString
+    ' The lists are made again in the new language, in the same order, so each keeps its place.
+    Dim MyListes() As ComboBox = {cbProtocole, cbBoucleDistant, cbProtocoleRFID, cbAntenneRFID, cbConfigurationFuseauHoraire, cbConfigurationProtocole, cbConfigurationTypeBoucle, cbConfigurationTonaliteBoucle}
+    Dim MyChoix() As Integer = MyListes.Select(Function(MyListe) MyListe.SelectedIndex).ToArray
     ChangerLangue()
+    For I As Integer = 0 To MyListes.Length - 1
+      MyListes(I).SelectedIndex = MyChoix(I)
+    Next
   End Sub
   ''' <summary>
   ''' Initialisation
@@ -351,10 +357,11 @@ Partial Public Class FormMain
   ''' Connecter ou déconnecter le décodeur
   ''' </summary>
   Private Sub btConnecter_Click(sender As Object, e As EventArgs) Handles btConnecter.Click
-    ' Any state other than Connecte, including a connection in progress, leads to an open attempt.
-    If Chronometre.Connexion <> Systeme.EnumConnexion.Connecte Then
+    ' Any open link, even one whose decoder has not answered yet, is closed: the button then reads
+    ' Déconnecter.
+    If Chronometre.Connexion = Systeme.EnumConnexion.Deconnecte Then
       OuvrirConnexion()
-      Timer1.Start()
+      If Chronometre.Connexion <> Systeme.EnumConnexion.Deconnecte Then Timer1.Start()
     Else
       Chronometre.FermerConnexion()
       Timer1.Stop()
@@ -376,6 +383,9 @@ Partial Public Class FormMain
         'Connexion com
         If (cbPortSerie.SelectedItem IsNot Nothing) Then
           Chronometre.OuvrirConnexion(cbPortSerie.SelectedItem.ToString, CType(cbProtocole.SelectedValue, Systeme.EnumProtocole))
+        Else
+          ' With no port, nothing is opened.
+          Exit Sub
         End If
       Case False
         'Connexion ip
@@ -418,14 +428,17 @@ Partial Public Class FormMain
   ''' Click sur le menu Mettre à jour le firmware
   ''' </summary>
   Private Sub tsmiMiseJourDecodeur_Click(sender As Object, e As EventArgs) Handles tsmiMiseJourDecodeur.Click
-    ' While the modal firmware dialog is open, received data does not reach txtLog. The connection
-    ' is then reopened with the current form settings before the handler is attached again.
+    ' While the modal firmware dialog is open, received data does not reach txtLog. A connection that
+    ' was open is then reopened with the current form settings before the handler is attached again.
     RemoveHandler Chronometre.DonneesRecues, AddressOf Chronometre_DonneesRecues
+    Dim MyOuvert As Boolean = Chronometre.Connexion <> Systeme.EnumConnexion.Deconnecte
     Dim MyFormFirmware As FormFirmware
     MyFormFirmware = New FormFirmware
     MyFormFirmware.ShowDialog()
-    Chronometre.FermerConnexion()
-    OuvrirConnexion()
+    If MyOuvert Then
+      Chronometre.FermerConnexion()
+      OuvrirConnexion()
+    End If
     AddHandler Chronometre.DonneesRecues, AddressOf Chronometre_DonneesRecues
     MyFormFirmware.Close()
     MyFormFirmware.Dispose()

@@ -126,6 +126,10 @@ Public Class FonctionsTests
             frm.Bounds = New Rectangle(Zone.X - 50, Zone.Y + 10, Zone.Width + 100, 200)
             Ecran.FormVisible(Screen.PrimaryScreen, frm)
             Assert.Equal(New Rectangle(Zone.X, Zone.Y + 10, Zone.Width, 200), frm.Bounds)
+            ' Wholly past the right and bottom edges, as on another screen: brought in whole.
+            frm.Bounds = New Rectangle(Zone.Right + 100, Zone.Bottom + 100, 300, 200)
+            Ecran.FormVisible(Screen.PrimaryScreen, frm)
+            Assert.Equal(New Rectangle(Zone.Right - 300, Zone.Bottom - 200, 300, 200), frm.Bounds)
             frm.Bounds = New Rectangle(Zone.X + 10, Zone.Y + 10, 300, 200)
             Ecran.FormVisible(Screen.PrimaryScreen, frm, True)
             Assert.Equal(New Rectangle(Zone.X + (Zone.Width - 300) \ 2, Zone.Y + (Zone.Height - 200) \ 2, 300, 200), frm.Bounds)

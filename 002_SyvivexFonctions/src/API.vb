@@ -35,13 +35,13 @@ Public Class API
 
 #Region "Registre windows"
     <DllImport("Advapi32.dll")>
-    Public Shared Function RegOpenKeyEx(hKey As UIntPtr, lpSubKey As String, ulOptions As UInteger, samDesired As Integer, ByRef phkResult As Int32) As UInteger
+    Public Shared Function RegOpenKeyEx(hKey As UIntPtr, lpSubKey As String, ulOptions As UInteger, samDesired As Integer, ByRef phkResult As IntPtr) As UInteger
     End Function
     <DllImport("Advapi32.dll")>
-    Public Shared Function RegCloseKey(hKey As Int32) As UInteger
+    Public Shared Function RegCloseKey(hKey As IntPtr) As UInteger
     End Function
     <DllImport("advapi32.dll")>
-    Public Shared Function RegQueryValueEx(hKey As Int32, lpValueName As String, lpReserved As Int32, ByRef lpType As UInteger, lpData As Text.StringBuilder, ByRef lpcbData As UInteger) As Int32
+    Public Shared Function RegQueryValueEx(hKey As IntPtr, lpValueName As String, lpReserved As Int32, ByRef lpType As UInteger, lpData As Text.StringBuilder, ByRef lpcbData As UInteger) As Int32
     End Function
 
     Public Enum EnumRuche As Integer
@@ -66,11 +66,11 @@ Public Class API
 
     ''' <summary>
     ''' Reads one value from a key under HKLM or HKCU. Returns Nothing when the key cannot be
-    ''' opened.
+    ''' opened or the value cannot be read.
     ''' </summary>
     Public Shared Function LireRegistre(ByVal Ruche As EnumRuche, ByVal Cle As String, ByVal Propriete As String) As String
         Dim htmp As UIntPtr = Nothing
-        Dim handleCle As Int32 = Nothing
+        Dim handleCle As IntPtr = Nothing
         ' nSize is in bytes. The query updates it to the size it actually wrote.
         Dim nSize As UInteger = 1024
         Dim str As New Text.StringBuilder(1024)
@@ -100,7 +100,7 @@ Public Class API
             If RegOpenKeyEx(htmp, Cle, 0, Droit, handleCle) <> 0 Then Return Nothing
 
             'Récupération de la propriété
-            RegQueryValueEx(handleCle, Propriete, 0, Nothing, str, nSize)
+            If RegQueryValueEx(handleCle, Propriete, 0, Nothing, str, nSize) <> 0 Then Return Nothing
             Return str.ToString
         Finally
             'On referme la clé de registre

@@ -84,7 +84,7 @@ Public Class Archive
     End Function
 
     Public Shared Function Decompresser(ByVal OctetsGzip() As Byte) As Byte()
-        Dim MemoryR As MemoryStream = Nothing, MemoryW As GZipStream = Nothing, MemoryU() As Byte = Nothing, MemoryByte(3) As Byte
+        Dim MemoryR As MemoryStream = Nothing, MemoryW As GZipStream = Nothing, MemoryU() As Byte = Nothing, MemoryByte(3) As Byte, Lus As Integer = 0, Nb As Integer
         Try
             MemoryR = New MemoryStream(OctetsGzip)
             MemoryW = New GZipStream(MemoryR, CompressionMode.Decompress)
@@ -96,7 +96,11 @@ Public Class Archive
             ReDim MemoryU(BitConverter.ToInt32(MemoryByte, 0) - 1)
             ' Rewind so the decompressor starts at the gzip header, not at the trailer just read.
             MemoryR.Position = 0
-            MemoryW.Read(MemoryU, 0, MemoryU.Length)
+            ' A read may give less than asked, so it goes on until the whole length or the end.
+            Do
+                Nb = MemoryW.Read(MemoryU, Lus, MemoryU.Length - Lus)
+                Lus += Nb
+            Loop While Nb <> 0 AndAlso Lus < MemoryU.Length
         Catch ex As Exception
             Call TraceApp.Ecrire(ex)
             Return Nothing

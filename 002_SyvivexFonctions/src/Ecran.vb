@@ -8,8 +8,11 @@ Public Class Ecran
     Public Shared Sub FormVisible(ByVal Ecran As Screen, ByVal frm As Form, Optional ByVal Centrer As Boolean = False)
         ' Clamps the left and top edges first, then shrinks the width and height against the new
         ' origin. For a working area at 0 that is 1920 wide, X = -50 and Width = 2000 become X = 0
-        ' and Width = 1920. Centring uses the size after shrinking.
+        ' and Width = 1920. A form wholly past the right or bottom edge is first brought in whole
+        ' against that edge. Centring uses the size after shrinking.
         Dim Position As Rectangle = frm.Bounds
+        If Position.X >= Ecran.WorkingArea.Right Then Position.X = Ecran.WorkingArea.Right - Position.Width
+        If Position.Y >= Ecran.WorkingArea.Bottom Then Position.Y = Ecran.WorkingArea.Bottom - Position.Height
         If Position.X < Ecran.WorkingArea.X Then Position.X = Ecran.WorkingArea.X
         If Position.Y < Ecran.WorkingArea.Y Then Position.Y = Ecran.WorkingArea.Y
         If Position.Right > Ecran.WorkingArea.Right Then Position.Width = Ecran.WorkingArea.Right - Position.X

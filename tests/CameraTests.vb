@@ -100,6 +100,37 @@ Public Class CameraTests
     End Sub
 
     <Fact>
+    Public Sub Video_ImagesArriveesEnsemble_ToutesDonnees()
+        ' A camera of the test's own that sends five small frames in one write, then waits.
+        Dim Ecoute As New TcpListener(IPAddress.Loopback, 0)
+        Ecoute.Start()
+        Threading.Tasks.Task.Run(Sub()
+                                     Using Client As TcpClient = Ecoute.AcceptTcpClient(), Flux As NetworkStream = Client.GetStream()
+                                         Dim Lecteur As New StreamReader(Flux, Encoding.ASCII)
+                                         Do While Lecteur.ReadLine() <> ""
+                                         Loop
+                                         Dim Reponse As New StringBuilder("HTTP/1.0 200 OK" & vbCrLf & "Content-Type: multipart/x-mixed-replace; boundary=b" & vbCrLf & vbCrLf)
+                                         For Taille As Integer = 11 To 15
+                                             Reponse.Append("--b" & vbCrLf & "Content-Type: image/jpeg" & vbCrLf & "Content-Length: " & Taille & vbCrLf & vbCrLf & New String("j"c, Taille) & vbCrLf)
+                                         Next
+                                         Dim Octets() As Byte = Encoding.ASCII.GetBytes(Reponse.ToString)
+                                         Flux.Write(Octets, 0, Octets.Length)
+                                         Thread.Sleep(3000)
+                                     End Using
+                                 End Sub)
+        Dim Cam As New Camera("127.0.0.1:" & CType(Ecoute.LocalEndpoint, IPEndPoint).Port, "root", "pass")
+        Dim Images As New List(Of Integer)
+        AddHandler Cam.ImagesRecues, Sub(s, e)
+                                         SyncLock Images : Images.AddRange(e.ImagesRecues.Select(Function(i) i.Octets.Length)) : End SyncLock
+                                     End Sub
+        Cam.LireVideoMPJG(10, 30)
+        SpinWait.SpinUntil(Function() Images.Count = 5, 2000)
+        Cam.FermerConnexion()
+        Ecoute.Stop()
+        Assert.Equal({11, 12, 13, 14, 15}, Images)
+    End Sub
+
+    <Fact>
     Public Sub Lectures_DonnentLaReponseEtLeCode_EtUnMauvaisMotDePasse401()
         Dim Cam As New Camera(_Adresse, "root", "pass")
         Dim Lectures As (Lire As Action, Commande As Camera.EnumCommande, Debut As String)() = {

@@ -328,13 +328,16 @@ Public Class Camera
         ConnexionHttp.Fermer()
     End Sub
     Private Sub BeginReadCallBack(ByVal ar As IAsyncResult)
-        Dim ConnexionHttp As ConnexionHttp
+        Dim ConnexionHttp As ConnexionHttp, ImagePrise As Boolean
         ConnexionHttp = ar.AsyncState
         Try
             Dim NbOctetsLus As Integer = ConnexionHttp.ReponseStream.EndRead(ar)
             If NbOctetsLus > 0 Then
                 ConnexionHttp.IndexBuffer += NbOctetsLus
                 If ConnexionHttp.Commande = EnumCommande.LireVideoMPJG Then
+                    ' A read can bring several frames: each is taken in turn, until what is left is partial.
+ImageSuivante:
+                    ImagePrise = False
                     If _TailleImage = 0 Then
                         Dim Ixd As Integer = RechercheIndexBuffer(ConnexionHttp.Buffer, {13, 10, 13, 10}, 0, ConnexionHttp.IndexBuffer - 1)
                         If Ixd <> -1 Then
@@ -366,6 +369,7 @@ Public Class Camera
                                 _NbOctets = 0
                             End If
                             _TailleImage = 0
+                            ImagePrise = True
                             'Si Images/Seconde > 10, attente de 100 ms entre chaque événement sinon affichage à chaque réception
                             If _ImagesSeconde > 10 Then
                                 'Vérification si la durée couverts par les images est supérieur à 100 ms
@@ -376,8 +380,9 @@ Public Class Camera
                             _ImagesRecues.Clear()
                         End If
                     End If
-                End If
 FinPas:
+                    If ImagePrise Then GoTo ImageSuivante
+                End If
                 DemarrerLectureAsynchrone(ConnexionHttp)
             Else
                 FermerConnexionHttp(ConnexionHttp)

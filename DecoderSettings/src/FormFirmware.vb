@@ -132,7 +132,7 @@ Public Class FormFirmware
         End If
     End Sub
 
-    Private Sub FormUpdateDecodeur_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FormFirmware_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If (_Envoi) Then
             e.Cancel = True
         Else

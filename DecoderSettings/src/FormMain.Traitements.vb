@@ -22,7 +22,7 @@ Partial Public Class FormMain
     Dim I As Integer
     Dim Langue() As String = Syvivex.Fonctions.Langue.ObtenirLangues
     Dim NomLangue() As String = Syvivex.Fonctions.Langue.ObtenirNomLangues
-    Dim MyImage As Bitmap, MyTmiEcrire As ToolStripMenuItem
+    Dim MyImage As Bitmap, MyTmiLangue As ToolStripMenuItem
     tsmiLangue.DropDownItems.Clear()
     ' Langue and NomLangue are read in parallel, so Langue must have at least as many entries as
     ' NomLangue.
@@ -34,10 +34,10 @@ Partial Public Class FormMain
       Catch ex As Exception
         MyImage = Nothing
       End Try
-      MyTmiEcrire = New ToolStripMenuItem(NomLangue(I), MyImage, AddressOf Langue_Click)
+      MyTmiLangue = New ToolStripMenuItem(NomLangue(I), MyImage, AddressOf Langue_Click)
       ' The culture code travels in Tag and is read back by Langue_Click.
-      MyTmiEcrire.Tag = Langue(I)
-      tsmiLangue.DropDownItems.Add(MyTmiEcrire)
+      MyTmiLangue.Tag = Langue(I)
+      tsmiLangue.DropDownItems.Add(MyTmiLangue)
     Next
   End Sub
   ''' <summary>
@@ -63,9 +63,7 @@ Partial Public Class FormMain
   ''' Click sur une langue
   ''' </summary>
   Private Sub Langue_Click(sender As Object, e As EventArgs)
-    Dim myTmi As ToolStripMenuItem
-    myTmi = DirectCast(sender, ToolStripMenuItem)
-    _MesParametres.Langue = myTmi.Tag.ToString
+    _MesParametres.Langue = DirectCast(sender, ToolStripMenuItem).Tag.ToString
     ' The lists are made again in the new language, in the same order, so each keeps its place.
     Dim MyListes() As ComboBox = {cbProtocole, cbBoucleDistant, cbProtocoleRFID, cbAntenneRFID, cbConfigurationFuseauHoraire, cbConfigurationProtocole, cbConfigurationTypeBoucle, cbConfigurationTonaliteBoucle}
     Dim MyChoix() As Integer = MyListes.Select(Function(MyListe) MyListe.SelectedIndex).ToArray
@@ -79,8 +77,8 @@ Partial Public Class FormMain
   ''' </summary>
   Private Sub Initialisation()
     Chronometre = New Systeme
-    D = DateTime.Now
-    E = DateTime.MinValue
+    DateClicPrecedent = DateTime.Now
+    DateClic = DateTime.MinValue
     _Buffer = New System.Text.StringBuilder
     _DerniereConfigurationIp = Nothing
     _DerniereConfigurationModuleEthernet = Nothing
@@ -102,7 +100,7 @@ Partial Public Class FormMain
     gbDecodeurDistant.Visible = False
     gbDecodeurDistantRFID.Visible = False
     AfficherConnexion()
-    _P = 0
+    _NbClics = 0
     _LireConfigurationChronometre = False
     _EcrireConfigurationModuleEthernet = False
     Chronometre.Params = _MesParametres.Params
@@ -734,12 +732,11 @@ Partial Public Class FormMain
   ''' Click sur le groupe des commandes : cinq clics rapides montrent le décodeur distant
   ''' </summary>
   Private Sub gbCommandesDecodeur_Click(sender As Object, e As EventArgs) Handles gbCommandesDecodeur.Click
-    ' D holds the previous click and E this one (Me.E: e is the event's argument); _P counts the
-    ' clicks that follow each other within a second.
-    Me.E = DateTime.Now
-    If Me.E.Subtract(D).TotalSeconds < 1 Then _P += 1 Else _P = 0
-    D = Me.E
-    If _P >= 4 Then
+    ' _NbClics counts the clicks that follow each other within a second.
+    DateClic = DateTime.Now
+    If DateClic.Subtract(DateClicPrecedent).TotalSeconds < 1 Then _NbClics += 1 Else _NbClics = 0
+    DateClicPrecedent = DateClic
+    If _NbClics >= 4 Then
       gbDecodeurDistant.Visible = True
       btEnvoyerNiveauBoucleDistant.Visible = True
       gbDateHeureDecodeur.Visible = False

@@ -20,12 +20,12 @@ Partial Public Class FormMain
     Private _DerniereConfigurationModuleEthernet As ConfigurationModuleEthernet
 
 #Region "Gestion étincelle"
-    Friend D, E As Date
+    Friend DateClicPrecedent, DateClic As Date
     ''' <summary>
     ''' The array has five fixed entries, and the last two are zero. Any index used with it must
     ''' stay within 0 to 4.
     ''' </summary>
-    Private _P As Integer, _TonaliteBoucle() As Integer = {1000, 700, 490, 0, 0}
+    Private _NbClics As Integer, _TonaliteBoucle() As Integer = {1000, 700, 490, 0, 0}
 #End Region
 
     ''' <summary>

@@ -42,8 +42,7 @@ Public Class FormPatienter
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        Dim MtrDateHeureFin As Date = Date.Now
-        Dim DureeEcoulee As TimeSpan = MtrDateHeureFin.Subtract(_DateHeureDebut)
+        Dim DureeEcoulee As TimeSpan = Date.Now.Subtract(_DateHeureDebut)
         ' Percent of all waits. With Durees 10 and 20, 5 s into the second wait gives (10 + 5) /
         ' 30 * 100 = 50.
         Dim NbSecondes As Integer = CInt(Math.Floor(DureeEcoulee.TotalSeconds))

@@ -23,7 +23,7 @@ Public Class Parametres
         Me.AddresseIP = "192.168.0.10"
         Me.PortDestination = 2008
         Me.PortLocal = 2008
-        Me.Protocole = 2
+        Me.Protocole = Syvivex.Chronometre.Systeme.EnumProtocole.SyvivexUsbV2012
         Dim Langues() As String = Syvivex.Fonctions.Langue.ObtenirLangues()
         Me.Langue = System.Globalization.CultureInfo.InstalledUICulture.TwoLetterISOLanguageName
         ' The OS UI language is kept only if ObtenirLangues lists it; otherwise English is used.

@@ -49,19 +49,19 @@ Public Class API
         HKEY_CURRENT_USER
     End Enum
     Public Enum EnumTypeRequete As Integer
-        QueryValue = &H1 'SHADER-Query-the-value-of-a-key-in-the-registry
-        SetValue = &H2 'SHADER-Create-or-delete-a-value-in-the-registry
-        CreateSubKey = &H4 'Create-a-subkey-of-the-registry
-        EnumerateSubKeys = &H8 'Enumerate-the-subkeys-of-the-registry
-        Notify = &H10 'SHADER-Receive-notification-when-the-contents-of-the-key-change-and(if-set-in-conjunction-with-the-EnumerateSubKeys-or-QueryValue-rights)-when-the-list-of-subkeys-is-changed
-        CreateLink = &H20 'Create-a-symbolic-link-in-the-registry
-        WOW64_32Key = &H200 'WOW64(Windows-on-Windows-64-bit)-allows-32-bit-utilities-to-access-both-the-32-bit-and-the-64-bit-portions-of-the-registry-for-64-bit-operating-systems.The-samDesired-flag-allows-access-to-a-specific-portion-of-the-registry.The-WOW64_32Key-flag-allows-access-by-32-bit-utilities-to-the-32-bit-portion-of-the-registry
-        WOW64_64Key = &H100 'WOW64-allows-32-bit-utilities-to-access-both-the-32-bit-and-the-64-bit-portions-of-the-registry-for-64-bit-operating-systems.The-samDesired-flag-allows-access-to-a-specific-portion-of-the-registry.The-WOW64_64Key-flag-allows-access-by-32-bit-utilities-to-the-64-bit-portion-of-the-registry64-bit-utilities-can-access-both-the-64-bit-and-the-32-bit-portions-of-the-registry-without-using-the-WOW64_64Key-and-WOW64_32Key-flags
-        WOW64_Res = &H300 'This-flag-is-not-defined-by-the-Win32-API.It-is-for-internal-use-only
-        Read = &H20019 'Permission-to-enumerate-subkeys-notifications-and-query-the-values-regardless-of-the-platform-architecture
-        Write = &H20006 'Permission-to-create-subkeys-in-the-registry-regardless-of-the-platform-architecture
-        Execute = &H20019 'Permission-to-enumerate-subkeys-notifications-and-query-the-values-regardless-of-the-platform-architecture
-        AllAccess = &HF003F 'Permission-for-all-access-regardless-of-the-platform-architecture -> idem ci-dessus - ~WOW64_Res - File-SPECIFIC_RIGHTS_ALL(&HFFFF)
+        QueryValue = &H1 'Query the values of a registry key
+        SetValue = &H2 'Create or delete a value in the registry
+        CreateSubKey = &H4 'Create a subkey of the registry
+        EnumerateSubKeys = &H8 'Enumerate the subkeys of the registry
+        Notify = &H10 'Receive notification when the contents of the key change and, with EnumerateSubKeys or QueryValue, when the list of subkeys changes
+        CreateLink = &H20 'Create a symbolic link in the registry
+        WOW64_32Key = &H200 'On a 64-bit system, access the 32-bit portion of the registry
+        WOW64_64Key = &H100 'On a 64-bit system, access the 64-bit portion of the registry from a 32-bit process; a 64-bit process sees it without either flag
+        WOW64_Res = &H300 'Not defined by the Win32 API: for internal use only
+        Read = &H20019 'Permission to enumerate subkeys, be notified and query the values, whatever the platform architecture
+        Write = &H20006 'Permission to create subkeys in the registry, whatever the platform architecture
+        Execute = &H20019 'Same as Read
+        AllAccess = &HF003F 'Permission for all access, whatever the platform architecture
     End Enum
 
     ''' <summary>
@@ -69,20 +69,20 @@ Public Class API
     ''' opened or the value cannot be read.
     ''' </summary>
     Public Shared Function LireRegistre(ByVal Ruche As EnumRuche, ByVal Cle As String, ByVal Propriete As String) As String
-        Dim htmp As UIntPtr = Nothing
+        Dim handleRuche As UIntPtr = Nothing
         Dim handleCle As IntPtr = Nothing
         ' nSize is in bytes. The query updates it to the size it actually wrote.
         Dim nSize As UInteger = 1024
-        Dim str As New Text.StringBuilder(1024)
+        Dim valeur As New Text.StringBuilder(1024)
         Try
             'Conversion de la ruche vers la ruche Windows
             Select Case Ruche
                 Case EnumRuche.HKEY_LOCAL_MACHINE
                     ' These are the predefined Win32 handle values for the two hives. Any other
-                    ' Ruche leaves htmp at zero.
-                    htmp = New UIntPtr(2147483650UI)
+                    ' Ruche leaves handleRuche at zero.
+                    handleRuche = New UIntPtr(2147483650UI)
                 Case EnumRuche.HKEY_CURRENT_USER
-                    htmp = New UIntPtr(2147483649UI)
+                    handleRuche = New UIntPtr(2147483649UI)
             End Select
 
             'Compatibilité 32/64bits
@@ -97,11 +97,11 @@ Public Class API
             End If
 
             'Ouverture de la clé
-            If RegOpenKeyEx(htmp, Cle, 0, Droit, handleCle) <> 0 Then Return Nothing
+            If RegOpenKeyEx(handleRuche, Cle, 0, Droit, handleCle) <> 0 Then Return Nothing
 
             'Récupération de la propriété
-            If RegQueryValueEx(handleCle, Propriete, 0, Nothing, str, nSize) <> 0 Then Return Nothing
-            Return str.ToString
+            If RegQueryValueEx(handleCle, Propriete, 0, Nothing, valeur, nSize) <> 0 Then Return Nothing
+            Return valeur.ToString
         Finally
             'On referme la clé de registre
             If handleCle <> Nothing Then RegCloseKey(handleCle)

@@ -40,21 +40,21 @@ Public Class Archive
     ''' Nothing.
     ''' </summary>
     Public Shared Function Compresser(ByVal Octets() As Byte) As Byte()
-        Dim MemoryR As MemoryStream = Nothing, MemoryW As GZipStream = Nothing
+        Dim Memoire As MemoryStream = Nothing, CompressionGZip As GZipStream = Nothing
         Try
-            MemoryR = New MemoryStream
-            MemoryW = New GZipStream(MemoryR, CompressionMode.Compress)
-            MemoryW.Write(Octets, 0, Octets.Length)
+            Memoire = New MemoryStream
+            CompressionGZip = New GZipStream(Memoire, CompressionMode.Compress)
+            CompressionGZip.Write(Octets, 0, Octets.Length)
         Catch ex As Exception
             Call TraceApp.Ecrire(ex)
             Return Nothing
         Finally
-            If MemoryW IsNot Nothing Then MemoryW.Close()
-            If MemoryR IsNot Nothing Then MemoryR.Close()
+            If CompressionGZip IsNot Nothing Then CompressionGZip.Close()
+            If Memoire IsNot Nothing Then Memoire.Close()
         End Try
         ' The gzip stream has to be closed before this point for the trailer to be present.
         ' ToArray still works on a closed MemoryStream.
-        Return MemoryR.ToArray
+        Return Memoire.ToArray
     End Function
 
     ''' <summary>
@@ -84,31 +84,31 @@ Public Class Archive
     End Function
 
     Public Shared Function Decompresser(ByVal OctetsGzip() As Byte) As Byte()
-        Dim MemoryR As MemoryStream = Nothing, MemoryW As GZipStream = Nothing, MemoryU() As Byte = Nothing, MemoryByte(3) As Byte, Lus As Integer = 0, Nb As Integer
+        Dim Memoire As MemoryStream = Nothing, CompressionGZip As GZipStream = Nothing, Octets() As Byte = Nothing, Taille(3) As Byte, Lus As Integer = 0, Nb As Integer
         Try
-            MemoryR = New MemoryStream(OctetsGzip)
-            MemoryW = New GZipStream(MemoryR, CompressionMode.Decompress)
+            Memoire = New MemoryStream(OctetsGzip)
+            CompressionGZip = New GZipStream(Memoire, CompressionMode.Decompress)
             ' The last 4 bytes of a gzip stream hold the uncompressed length, little-endian. For
-            ' example, 10 00 00 00 sizes MemoryU to 16 bytes. Input shorter than 4 bytes makes
+            ' example, 10 00 00 00 sizes Octets to 16 bytes. Input shorter than 4 bytes makes
             ' Position negative, which throws and yields Nothing.
-            MemoryR.Position = MemoryR.Length - 4
-            MemoryR.Read(MemoryByte, 0, 4)
-            ReDim MemoryU(BitConverter.ToInt32(MemoryByte, 0) - 1)
+            Memoire.Position = Memoire.Length - 4
+            Memoire.Read(Taille, 0, 4)
+            ReDim Octets(BitConverter.ToInt32(Taille, 0) - 1)
             ' Rewind so the decompressor starts at the gzip header, not at the trailer just read.
-            MemoryR.Position = 0
+            Memoire.Position = 0
             ' A read may give less than asked, so it goes on until the whole length or the end.
             Do
-                Nb = MemoryW.Read(MemoryU, Lus, MemoryU.Length - Lus)
+                Nb = CompressionGZip.Read(Octets, Lus, Octets.Length - Lus)
                 Lus += Nb
-            Loop While Nb <> 0 AndAlso Lus < MemoryU.Length
+            Loop While Nb <> 0 AndAlso Lus < Octets.Length
         Catch ex As Exception
             Call TraceApp.Ecrire(ex)
             Return Nothing
         Finally
-            If MemoryW IsNot Nothing Then MemoryW.Close()
-            If MemoryR IsNot Nothing Then MemoryR.Close()
+            If CompressionGZip IsNot Nothing Then CompressionGZip.Close()
+            If Memoire IsNot Nothing Then Memoire.Close()
         End Try
-        Return MemoryU
+        Return Octets
     End Function
 
 End Class

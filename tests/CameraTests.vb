@@ -85,7 +85,7 @@ Public Class CameraTests
         AddHandler Cam.ConnexionChange, Sub(s, e)
                                             SyncLock Connecte : Connecte.Add(Cam.Connecte) : End SyncLock
                                         End Sub
-        Cam.LireVideoMPJG(10, 30)
+        Cam.LireVideoMJPG(10, 30)
         Assert.True(SpinWait.SpinUntil(Function() Images.Count >= 25, 10000), "too few frames")
         Cam.FermerConnexion()
         Assert.True(SpinWait.SpinUntil(Function() Connecte.Count = 2 AndAlso Lignes().Any(Function(l) l.StartsWith("/axis-cgi/mjpg/video.cgi: end")), 5000), "the stream did not end")
@@ -123,7 +123,7 @@ Public Class CameraTests
         AddHandler Cam.ImagesRecues, Sub(s, e)
                                          SyncLock Images : Images.AddRange(e.ImagesRecues.Select(Function(i) i.Octets.Length)) : End SyncLock
                                      End Sub
-        Cam.LireVideoMPJG(10, 30)
+        Cam.LireVideoMJPG(10, 30)
         SpinWait.SpinUntil(Function() Images.Count = 5, 2000)
         Cam.FermerConnexion()
         Ecoute.Stop()

@@ -23,7 +23,7 @@ Module Exemple
         Cam.LireAdresseMAC()
         Reponse.WaitOne(5000)
 
-        Cam.LireVideoMPJG(10, 30)
+        Cam.LireVideoMJPG(10, 30)
         For Seconde As Integer = 1 To 3
             Thread.Sleep(1000)
             Console.WriteLine("Frames/s: " & Cam.ImagesParSeconde & ", bytes/s: " & Cam.OctetsParSeconde)

@@ -35,7 +35,7 @@ Public Class Camera
     Private _MiseAuPointAutomatiqueOpticsSetup As Boolean
 
     Public Enum EnumCommande
-        LireVideoMPJG
+        LireVideoMJPG
         LireResolutions
         LireAdresseMAC
         LirePTZSupport
@@ -176,13 +176,13 @@ Public Class Camera
         Me._Utilisateur = Utilisateur
         Me._MotPasse = MotPasse
     End Sub
-    Public Sub LireVideoMPJG(ByVal ImagesSeconde As Integer, ByVal Compression As Integer, Optional ByVal Resolution As String = "")
+    Public Sub LireVideoMJPG(ByVal ImagesSeconde As Integer, ByVal Compression As Integer, Optional ByVal Resolution As String = "")
         _ImagesSeconde = ImagesSeconde
         _Compression = Compression
         _Resolution = Resolution
         Dim Arguments As String = "fps=" & ImagesSeconde & "&compression=" & Compression
         If Resolution <> "" Then Arguments &= "&resolution=" & Resolution
-        EnvoyerCommande(EnumCommande.LireVideoMPJG, Arguments)
+        EnvoyerCommande(EnumCommande.LireVideoMJPG, Arguments)
     End Sub
     Public Sub LireResolutions()
         EnvoyerCommande(EnumCommande.LireResolutions, "group=Properties.Image.Resolution")
@@ -246,7 +246,7 @@ Public Class Camera
             Dim ConnexionHttp As New ConnexionHttp(Commande)
             Dim TimeOut As Integer = 2000
             Select Case Commande
-                Case EnumCommande.LireVideoMPJG
+                Case EnumCommande.LireVideoMJPG
                     ConnexionHttp.RequeteHttp = WebRequest.Create("http://" & _AdresseIp & "/axis-cgi/mjpg/video.cgi?" & Arguments)
                     _StopWatch.Start()
                     _DateHeureConnexion = System.DateTime.Now
@@ -283,11 +283,11 @@ Public Class Camera
         Try
             ConnexionHttp.ReponseHttp = ConnexionHttp.RequeteHttp.EndGetResponse(ar)
             If ConnexionHttp.ReponseHttp.StatusCode = HttpStatusCode.OK Then
-                If ConnexionHttp.Commande = EnumCommande.LireVideoMPJG Then
+                If ConnexionHttp.Commande = EnumCommande.LireVideoMJPG Then
                     _Boundary = "--" & ConnexionHttp.ReponseHttp.ContentType.Substring(ConnexionHttp.ReponseHttp.ContentType.IndexOf("boundary=") + 9)
                 End If
                 ConnexionHttp.ReponseStream = ConnexionHttp.ReponseHttp.GetResponseStream
-                If ConnexionHttp.Commande = EnumCommande.LireVideoMPJG Then
+                If ConnexionHttp.Commande = EnumCommande.LireVideoMJPG Then
                     _SignalFermeture = New System.Threading.AutoResetEvent(False)
                     _Connecte = True
                     RaiseEvent ConnexionChange(Me, New EventArgs())
@@ -317,10 +317,10 @@ Public Class Camera
         End If
     End Sub
     Private Sub FermerConnexionHttp(ByVal ConnexionHttp As ConnexionHttp)
-        If Not (_Arreter AndAlso ConnexionHttp.Commande = EnumCommande.LireVideoMPJG) Then
+        If Not (_Arreter AndAlso ConnexionHttp.Commande = EnumCommande.LireVideoMJPG) Then
             RaiseEvent DonneesRecues(Me, New EventArgsCamera(ConnexionHttp))
         End If
-        If ConnexionHttp.Commande = EnumCommande.LireVideoMPJG Then
+        If ConnexionHttp.Commande = EnumCommande.LireVideoMJPG Then
             _Connecte = False
             If _SignalFermeture IsNot Nothing Then _SignalFermeture.Set()
             RaiseEvent ConnexionChange(Me, New EventArgs())
@@ -334,7 +334,7 @@ Public Class Camera
             Dim NbOctetsLus As Integer = ConnexionHttp.ReponseStream.EndRead(ar)
             If NbOctetsLus > 0 Then
                 ConnexionHttp.IndexBuffer += NbOctetsLus
-                If ConnexionHttp.Commande = EnumCommande.LireVideoMPJG Then
+                If ConnexionHttp.Commande = EnumCommande.LireVideoMJPG Then
                     ' A read can bring several frames: each is taken in turn, until what is left is partial.
 ImageSuivante:
                     ImagePrise = False

@@ -1,5 +1,5 @@
 ''' <summary>
-''' CameraRecorder's CouleurMenu (C4) and ModuleCommun (C5). They need DISPLAY.
+''' CameraRecorder's CouleurMenu and ModuleCommun. They need DISPLAY.
 ''' </summary>
 Public Class CameraRecorderTests
 

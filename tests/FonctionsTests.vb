@@ -2,7 +2,7 @@ Imports System.IO
 Imports Syvivex.Fonctions
 
 ''' <summary>
-''' Syvivex.Fonctions: F1 Archive, F2 CRC, F3 Conversion, F4 Ecran (needs DISPLAY), and the
+''' Syvivex.Fonctions: Archive, CRC, Conversion, Ecran (needs DISPLAY), and the
 ''' SerialiserXml and TraceApp that the program relies on.
 ''' </summary>
 Public Class FonctionsTests

@@ -5,7 +5,7 @@ Imports Syvivex.Chronometre
 Imports Tests.ThreadUi
 
 ''' <summary>
-''' The firmware update from FormMain's menu through FormFirmware, to the stand-in (D15).
+''' The firmware update from FormMain's menu through FormFirmware, to the stand-in.
 ''' </summary>
 <Collection("Decodeur")>
 Public Class FormFirmwareTests

@@ -4,7 +4,7 @@ Imports DecoderSettings
 Imports Tests.ThreadUi
 
 ''' <summary>
-''' FormMain's Configuration tab and module search against the decoder stand-in (D11-D14).
+''' FormMain's Configuration tab and module search against the decoder stand-in.
 ''' </summary>
 <Collection("Decodeur")>
 Public Class FormMainConfigurationTests

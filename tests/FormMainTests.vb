@@ -6,7 +6,7 @@ Imports Syvivex.Chronometre
 Imports Tests.ThreadUi
 
 ''' <summary>
-''' FormMain as the program creates it (D1-D4, D16), and against the decoder stand-in (D5-D10).
+''' FormMain as the program creates it, alone and against the decoder stand-in.
 ''' </summary>
 <Collection("Decodeur")>
 Public Class FormMainTests

@@ -5,17 +5,17 @@
 Module Programme
 
     Sub Main()
-        ' F1 Archive: gzip bytes and back.
+        ' Archive: gzip bytes and back.
         Dim Texte As String = String.Concat(Enumerable.Repeat("Syvivex ", 50))
         Dim Gzip() As Byte = Archive.Compresser(Text.Encoding.ASCII.GetBytes(Texte))
         Console.WriteLine("Archive: {0} bytes -> gzip {1} bytes -> back equal: {2}", Texte.Length, Gzip.Length, Text.Encoding.ASCII.GetString(Archive.Decompresser(Gzip)) = Texte)
 
-        ' F2 CRC: the check values over "123456789".
+        ' CRC: the check values over "123456789".
         Console.WriteLine("CRC-16/CCITT-FALSE: {0:X4}", CRC.CalculerCrc("123456789", &H1021, &HFFFF))
         Console.WriteLine("CRC-16/MODBUS: {0:X4}", CRC.CalculerCrcInverser("123456789", &HA001, &HFFFF))
         Console.WriteLine("CRC-32: {0:X8}", CRC.CalculerCrcInverser("123456789", &HEDB88320UI, &HFFFFFFFFUI) Xor &HFFFFFFFFUI)
 
-        ' F3 Conversion, named in full: Microsoft.VisualBasic has a Conversion module too.
+        ' Conversion, named in full: Microsoft.VisualBasic has a Conversion module too.
         Console.WriteLine("TimeSpanToString(1 h 2 min 3 s, ""mm\:ss""): {0}", Syvivex.Fonctions.Conversion.TimeSpanToString(New TimeSpan(1, 2, 3), "mm\:ss"))
         Console.WriteLine("StringToInteger(""ab-12x34""): {0}", Syvivex.Fonctions.Conversion.StringToInteger("ab-12x34"))
         Console.WriteLine("Tronquer(-2.789, 2): {0}", Syvivex.Fonctions.Conversion.Tronquer(-2.789, 2))
@@ -24,7 +24,7 @@ Module Programme
         Syvivex.Fonctions.Conversion.ContentAlignmentToStringAlignment(ContentAlignment.BottomCenter, Horizontal, Vertical)
         Console.WriteLine("BottomCenter: {0}/{1} -> {2}", Horizontal, Vertical, Syvivex.Fonctions.Conversion.StringAlignmentToContentAlignment(Horizontal, Vertical))
 
-        ' F4 Ecran: only with a display.
+        ' Ecran: only with a display.
         If Environment.OSVersion.Platform = PlatformID.Unix AndAlso String.IsNullOrEmpty(Environment.GetEnvironmentVariable("DISPLAY")) Then
             Console.WriteLine("Ecran: no display (set DISPLAY)")
             Return

@@ -129,14 +129,14 @@ Partial Public Class FormMain
     lblPortLocal.Text = My.Resources.lang.PortLocal & " :"
     lblProtocole.Text = My.Resources.lang.Protocole & " :"
     MyList.Clear()
-    MyList.Add(New Controles.IntItem(CInt(Systeme.EnumProtocole.SyvivexStandard), Systeme.ListeProtocole(Systeme.EnumProtocole.SyvivexStandard)))
-    MyList.Add(New Controles.IntItem(CInt(Systeme.EnumProtocole.SyvivexUsbV2012), Systeme.ListeProtocole(Systeme.EnumProtocole.SyvivexUsbV2012)))
+    MyList.Add(New Controles.IntItem(Systeme.EnumProtocole.SyvivexStandard, Systeme.ListeProtocole(Systeme.EnumProtocole.SyvivexStandard)))
+    MyList.Add(New Controles.IntItem(Systeme.EnumProtocole.SyvivexUsbV2012, Systeme.ListeProtocole(Systeme.EnumProtocole.SyvivexUsbV2012)))
     ' This entry reuses the SyvivexStandard Id. Setting SelectedValue to that Id selects the
     ' first matching item, never this one.
-    MyList.Add(New Controles.IntItem(CInt(Systeme.EnumProtocole.SyvivexStandard), "Syvivex Distant (9600)"))
-    MyList.Add(New Controles.IntItem(CInt(Systeme.EnumProtocole.CP540WP26), Systeme.ListeProtocole(Systeme.EnumProtocole.CP540WP26)))
-    MyList.Add(New Controles.IntItem(CInt(Systeme.EnumProtocole.CP540WP27), Systeme.ListeProtocole(Systeme.EnumProtocole.CP540WP27)))
-    MyList.Add(New Controles.IntItem(CInt(Systeme.EnumProtocole.VelacoomIsoSport), Systeme.ListeProtocole(Systeme.EnumProtocole.VelacoomIsoSport)))
+    MyList.Add(New Controles.IntItem(Systeme.EnumProtocole.SyvivexStandard, "Syvivex Distant (9600)"))
+    MyList.Add(New Controles.IntItem(Systeme.EnumProtocole.CP540WP26, Systeme.ListeProtocole(Systeme.EnumProtocole.CP540WP26)))
+    MyList.Add(New Controles.IntItem(Systeme.EnumProtocole.CP540WP27, Systeme.ListeProtocole(Systeme.EnumProtocole.CP540WP27)))
+    MyList.Add(New Controles.IntItem(Systeme.EnumProtocole.VelacoomIsoSport, Systeme.ListeProtocole(Systeme.EnumProtocole.VelacoomIsoSport)))
     cbProtocole.ValueMember = "Id"
     cbProtocole.DisplayMember = "Valeur"
     cbProtocole.DataSource = MyList.ToArray
@@ -178,9 +178,9 @@ Partial Public Class FormMain
     gbDecodeurDistantRFID.Text = My.Resources.lang.DecodeurDistant & " (RFID)"
     lblProtocoleRFID.Text = My.Resources.lang.Protocole & " :"
     MyList.Clear()
-    MyList.Add(New Controles.IntItem(CInt(Systeme.EnumProtocole.DistantSyvivex), My.Resources.lang.DistantSyvivex))
-    MyList.Add(New Controles.IntItem(CInt(Systeme.EnumProtocole.DistantCp540wp26), My.Resources.lang.DistantCP540WP26))
-    MyList.Add(New Controles.IntItem(CInt(Systeme.EnumProtocole.DistantCp540wp27), My.Resources.lang.DistantCP540WP27))
+    MyList.Add(New Controles.IntItem(Systeme.EnumProtocole.DistantSyvivex, My.Resources.lang.DistantSyvivex))
+    MyList.Add(New Controles.IntItem(Systeme.EnumProtocole.DistantCp540wp26, My.Resources.lang.DistantCP540WP26))
+    MyList.Add(New Controles.IntItem(Systeme.EnumProtocole.DistantCp540wp27, My.Resources.lang.DistantCP540WP27))
     cbProtocoleRFID.ValueMember = "Id"
     cbProtocoleRFID.DisplayMember = "Valeur"
     cbProtocoleRFID.DataSource = MyList.ToArray
@@ -221,9 +221,9 @@ Partial Public Class FormMain
     chkConfigurationDetecterNiveauMaximum.Text = My.Resources.lang.DetecterTranspondeurNiveauMaximum
     lblConfigurationProtocole.Text = My.Resources.lang.Protocole & " :"
     MyList.Clear()
-    MyList.Add(New Controles.IntItem(CInt(Systeme.EnumProtocole.SyvivexUsbV2012), Systeme.ListeProtocole(Systeme.EnumProtocole.SyvivexUsbV2012)))
-    MyList.Add(New Controles.IntItem(CInt(Systeme.EnumProtocole.SyvivexStandard), Systeme.ListeProtocole(Systeme.EnumProtocole.SyvivexStandard)))
-    MyList.Add(New Controles.IntItem(CInt(Systeme.EnumProtocole.VelacoomIsoSport), Systeme.ListeProtocole(Systeme.EnumProtocole.VelacoomIsoSport)))
+    MyList.Add(New Controles.IntItem(Systeme.EnumProtocole.SyvivexUsbV2012, Systeme.ListeProtocole(Systeme.EnumProtocole.SyvivexUsbV2012)))
+    MyList.Add(New Controles.IntItem(Systeme.EnumProtocole.SyvivexStandard, Systeme.ListeProtocole(Systeme.EnumProtocole.SyvivexStandard)))
+    MyList.Add(New Controles.IntItem(Systeme.EnumProtocole.VelacoomIsoSport, Systeme.ListeProtocole(Systeme.EnumProtocole.VelacoomIsoSport)))
     cbConfigurationProtocole.ValueMember = "Id"
     cbConfigurationProtocole.DisplayMember = "Valeur"
     cbConfigurationProtocole.DataSource = MyList.ToArray

@@ -556,7 +556,7 @@ Partial Public Class FormMain
   Private Sub Chronometre_EcrireConfigurationModuleEthernetTerminee(Sender As Object, e As EventArgsConfigurationModuleEthernet) Handles Chronometre.EcrireConfigurationModuleEthernetTerminee
     Try
       If InvokeRequired Then
-        BeginInvoke(New DelegateLireConfigurationModuleEthernetTerminee(AddressOf Chronometre_EcrireConfigurationModuleEthernetTerminee), Sender, e)
+        BeginInvoke(New DelegateEcrireConfigurationModuleEthernetTerminee(AddressOf Chronometre_EcrireConfigurationModuleEthernetTerminee), Sender, e)
         Exit Sub
       End If
       If e.Succes = True Then
